@@ -195,8 +195,9 @@ Public Class TrackBar
     Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
         MyBase.OnMouseMove(e)
         If m_Down = ePart.Thumb Then Value = ValueAt(Along(e.Location))
-        If PartAt(e.Location) <> m_Hover Then
-            m_Hover = PartAt(e.Location)
+        Dim part As ePart = PartAt(e.Location)
+        If part <> m_Hover Then
+            m_Hover = part
             Invalidate()
         End If
     End Sub
