@@ -31,7 +31,7 @@ Public Class MapNavTests
         target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
     End Sub
 
-    Private Shared Function Left(ByVal x As Integer, ByVal y As Integer) As MouseEventArgs
+    Private Shared Function LeftPress(ByVal x As Integer, ByVal y As Integer) As MouseEventArgs
         Return New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
     End Function
 
@@ -54,14 +54,14 @@ Public Class MapNavTests
 
     <Fact>
     Public Sub PadPansWhileHeld()
-        Raise(pad, "OnMouseDown", Left(pad.Width - 2, pad.Height \ 2))
+        Raise(pad, "OnMouseDown", LeftPress(pad.Width - 2, pad.Height \ 2))
         AssertExtents(66.67, 0, 1066.67, 1000)
         Assert.True(nav.tmrZoomTool.Enabled)
 
         Raise(nav.tmrZoomTool, "OnTick", EventArgs.Empty)
         AssertExtents(133.33, 0, 1133.33, 1000)
 
-        Raise(pad, "OnMouseUp", Left(pad.Width - 2, pad.Height \ 2))
+        Raise(pad, "OnMouseUp", LeftPress(pad.Width - 2, pad.Height \ 2))
         Assert.False(nav.tmrZoomTool.Enabled)
         Raise(nav.tmrZoomTool, "OnTick", EventArgs.Empty)
         AssertExtents(133.33, 0, 1133.33, 1000)
@@ -86,15 +86,15 @@ Public Class MapNavTests
         Dim changes As Integer = 0
         AddHandler trk.ValueChanged, Sub() changes += 1
 
-        Raise(trk, "OnMouseDown", Left(trk.Width \ 2, ThumbY(0)))
-        Raise(trk, "OnMouseMove", Left(trk.Width \ 2, ThumbY(6)))
-        Raise(trk, "OnMouseUp", Left(trk.Width \ 2, ThumbY(6)))
+        Raise(trk, "OnMouseDown", LeftPress(trk.Width \ 2, ThumbY(0)))
+        Raise(trk, "OnMouseMove", LeftPress(trk.Width \ 2, ThumbY(6)))
+        Raise(trk, "OnMouseUp", LeftPress(trk.Width \ 2, ThumbY(6)))
         Assert.Equal(6, trk.Value)
 
-        Raise(trk, "OnMouseDown", Left(trk.Width \ 2, 2))
+        Raise(trk, "OnMouseDown", LeftPress(trk.Width \ 2, 2))
         Assert.Equal(7, trk.Value)
 
-        Raise(trk, "OnMouseDown", Left(trk.Width \ 2, ThumbY(2)))
+        Raise(trk, "OnMouseDown", LeftPress(trk.Width \ 2, ThumbY(2)))
         Assert.Equal(4, trk.Value)
         Assert.Equal(3, changes)
 
@@ -113,7 +113,7 @@ Public Class MapNavTests
     <InlineData(14, 27, 0, 1)>
     <InlineData(14, 14, 0, 0)>
     Public Sub PadThirdsPickTheDirection(ByVal x As Integer, ByVal y As Integer, ByVal dx As Integer, ByVal dy As Integer)
-        Raise(pad, "OnMouseDown", Left(x, y))
+        Raise(pad, "OnMouseDown", LeftPress(x, y))
         ' Screen y grows downwards, map y upwards: the top third pans up.
         AssertExtents(dx * 66.67, -dy * 66.67, 1000 + dx * 66.67, 1000 - dy * 66.67)
         Assert.Equal(dx <> 0 Or dy <> 0, nav.tmrZoomTool.Enabled)
