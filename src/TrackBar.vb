@@ -171,8 +171,9 @@ Public Class TrackBar
     End Function
 
     Private Function PartAt(ByVal p As Point) As ePart
-        If Along(p) >= Length - ButtonLength Then Return ePart.UpButton
-        If Along(p) < ButtonLength Then Return ePart.DownButton
+        Dim a As Single = Along(p)
+        If a >= Length - ButtonLength Then Return ePart.UpButton
+        If a < ButtonLength Then Return ePart.DownButton
         If ThumbBox().Contains(p) Then Return ePart.Thumb
         Return ePart.Track
     End Function

@@ -35,8 +35,8 @@ Public Class MapNavTests
         Return New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
     End Function
 
-    ' The trkZoomTool thumb's centre, from the bottom, at value v: the arrow buttons are as long as
-    ' the slider is wide and the thumb is 10 long.
+    ' The y of trkZoomTool's thumb centre at value v, which counts up from the bottom: the arrow
+    ' buttons are as long as the slider is wide and the thumb is 10 long.
     Private Function ThumbY(ByVal v As Integer) As Integer
         Dim a0 As Integer = trk.Width + 5
         Return trk.Height - a0 - (trk.Height - 2 * a0) * v \ 10
