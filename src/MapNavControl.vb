@@ -207,26 +207,28 @@ Public Class MapNavControl
     ''' <summary>
     ''' The pad is split into thirds, and horizontal is tested first, so corners pan left or right.
     ''' On a 29-pixel pad, x above 19.14 pans right. The centre does nothing and leaves the timer as
-    ''' it was. Dragging calls this again, so the direction follows the mouse.
+    ''' it was. Dragging calls this again, so the direction follows the mouse; it steps only when
+    ''' the direction changes, and the timer repeats the step while the button is held.
     ''' </summary>
     Private Sub PanMap(ByVal x, ByVal y)
+        Dim oldTag As Object = tmrZoomTool.Tag
         m_Map.DisableWaitCursor = True
         If x > (picJoyStick.Width * 0.66) Then
             tmrZoomTool.Tag = "panningright"
             tmrZoomTool.Enabled = True
-            PanRightOneStep()
+            If oldTag <> "panningright" Then PanRightOneStep()
         ElseIf x < (picJoyStick.Width * 0.33) Then
             tmrZoomTool.Tag = "panningleft"
             tmrZoomTool.Enabled = True
-            PanLeftOneStep()
+            If oldTag <> "panningleft" Then PanLeftOneStep()
         ElseIf y > (picJoyStick.Height * 0.66) Then
             tmrZoomTool.Tag = "panningdown"
             tmrZoomTool.Enabled = True
-            PanDownOneStep()
+            If oldTag <> "panningdown" Then PanDownOneStep()
         ElseIf y < (picJoyStick.Height * 0.33) Then
             tmrZoomTool.Tag = "panningup"
             tmrZoomTool.Enabled = True
-            PanUpOneStep()
+            If oldTag <> "panningup" Then PanUpOneStep()
         End If
     End Sub
 
