@@ -155,8 +155,8 @@ Public Class MapNavControl
             Dim ext As MapWinGIS.Extents = m_Map.Extents
             ' The step is a fifteenth of the current span, so it shrinks as the map zooms in. A
             ' 1500-wide view moves 100 per step.
-            Dim step_ As Double = (ext.xMax - ext.xMin) / 15
-            ext.SetBounds(ext.xMin + step_, ext.yMin, ext.zMin, ext.xMax + step_, ext.yMax, ext.zMax)
+            Dim stepSize As Double = (ext.xMax - ext.xMin) / 15
+            ext.SetBounds(ext.xMin + stepSize, ext.yMin, ext.zMin, ext.xMax + stepSize, ext.yMax, ext.zMax)
             m_Map.Extents = ext
         End If
     End Sub
@@ -164,8 +164,8 @@ Public Class MapNavControl
     Private Sub PanLeftOneStep()
         If m_Map.NumLayers > 0 Then
             Dim ext As MapWinGIS.Extents = m_Map.Extents
-            Dim step_ As Double = (ext.xMax - ext.xMin) / 15
-            ext.SetBounds(ext.xMin - step_, ext.yMin, ext.zMin, ext.xMax - step_, ext.yMax, ext.zMax)
+            Dim stepSize As Double = (ext.xMax - ext.xMin) / 15
+            ext.SetBounds(ext.xMin - stepSize, ext.yMin, ext.zMin, ext.xMax - stepSize, ext.yMax, ext.zMax)
             m_Map.Extents = ext
         End If
     End Sub
@@ -173,8 +173,8 @@ Public Class MapNavControl
     Private Sub PanUpOneStep()
         If m_Map.NumLayers > 0 Then
             Dim ext As MapWinGIS.Extents = m_Map.Extents
-            Dim step_ As Double = (ext.yMax - ext.yMin) / 15
-            ext.SetBounds(ext.xMin, ext.yMin + step_, ext.zMin, ext.xMax, ext.yMax + step_, ext.zMax)
+            Dim stepSize As Double = (ext.yMax - ext.yMin) / 15
+            ext.SetBounds(ext.xMin, ext.yMin + stepSize, ext.zMin, ext.xMax, ext.yMax + stepSize, ext.zMax)
             m_Map.Extents = ext
         End If
     End Sub
@@ -182,8 +182,8 @@ Public Class MapNavControl
     Private Sub PanDownOneStep()
         If m_Map.NumLayers > 0 Then
             Dim ext As MapWinGIS.Extents = m_Map.Extents
-            Dim step_ As Double = (ext.yMax - ext.yMin) / 15
-            ext.SetBounds(ext.xMin, ext.yMin - step_, ext.zMin, ext.xMax, ext.yMax - step_, ext.zMax)
+            Dim stepSize As Double = (ext.yMax - ext.yMin) / 15
+            ext.SetBounds(ext.xMin, ext.yMin - stepSize, ext.zMin, ext.xMax, ext.yMax - stepSize, ext.zMax)
             m_Map.Extents = ext
         End If
     End Sub
