@@ -266,15 +266,15 @@ Public Class MapNavControl
 
 
             ' The extent at slider value 10, the tightest zoom the slider shows.
-            Dim maxAllowableMeterWidth As Double = m_MaxWidth - 10 * m_SliderStepSizeX
-            Dim maxAllowableMeterHeight As Double = m_MaxHeight - 10 * m_SliderStepSizeY
+            Dim minWidth As Double = m_MaxWidth - 10 * m_SliderStepSizeX
+            Dim minHeight As Double = m_MaxHeight - 10 * m_SliderStepSizeY
 
             ' Only height decides whether the slider pins at 0 or at 10.
             If height > m_MaxHeight Then
                 m_ValChangingFlag = True
                 trkZoomTool.Value = 0
                 m_ValChangingFlag = False
-            ElseIf height < maxAllowableMeterHeight Then
+            ElseIf height < minHeight Then
                 m_ValChangingFlag = True
                 trkZoomTool.Value = 10
                 m_ValChangingFlag = False
@@ -283,7 +283,7 @@ Public Class MapNavControl
                 ' extents, inverts it and scales it to 0 to 10. With MaxHeight 1000, step 50 and
                 ' height 750, the height fraction is 0.5. If the width fraction is also 0.5, the
                 ' value is 5.
-                Dim relZoom As Integer = CInt((1 - ((height - maxAllowableMeterHeight) / (m_MaxHeight - maxAllowableMeterHeight) + (width - maxAllowableMeterWidth) / (m_MaxWidth - maxAllowableMeterWidth)) / 2) * 100 / 10)
+                Dim relZoom As Integer = CInt((1 - ((height - minHeight) / (m_MaxHeight - minHeight) + (width - minWidth) / (m_MaxWidth - minWidth)) / 2) * 100 / 10)
                 m_ValChangingFlag = True
                 trkZoomTool.Value = relZoom
                 m_ValChangingFlag = False
