@@ -132,7 +132,7 @@ Public Class MapNavControl
         m_ExtChangingFlag = True
         ' The slider tops out at 10, so beyond it the map is zoomed directly. The flag keeps any
         ' ExtentsChanged raised during this step from moving the slider.
-        If trkZoomTool.Value < 10 Then
+        If trkZoomTool.Value < trkZoomTool.MaxValue Then
             trkZoomTool.Value += 1
         Else
             m_Map.ZoomIn(0.02)
@@ -142,7 +142,7 @@ Public Class MapNavControl
 
     Private Sub ZoomOutOneStep()
         m_ExtChangingFlag = True
-        If trkZoomTool.Value > 0 Then
+        If trkZoomTool.Value > trkZoomTool.MinValue Then
             trkZoomTool.Value -= 1
         Else
             m_Map.ZoomOut(0.05)
@@ -266,17 +266,17 @@ Public Class MapNavControl
 
 
             ' The extent at slider value 10, the tightest zoom the slider shows.
-            Dim minWidth As Double = m_MaxWidth - 10 * m_SliderStepSizeX
-            Dim minHeight As Double = m_MaxHeight - 10 * m_SliderStepSizeY
+            Dim minWidth As Double = m_MaxWidth - trkZoomTool.MaxValue * m_SliderStepSizeX
+            Dim minHeight As Double = m_MaxHeight - trkZoomTool.MaxValue * m_SliderStepSizeY
 
             ' Only height decides whether the slider pins at 0 or at 10.
             If height > m_MaxHeight Then
                 m_ValChangingFlag = True
-                trkZoomTool.Value = 0
+                trkZoomTool.Value = trkZoomTool.MinValue
                 m_ValChangingFlag = False
             ElseIf height < minHeight Then
                 m_ValChangingFlag = True
-                trkZoomTool.Value = 10
+                trkZoomTool.Value = trkZoomTool.MaxValue
                 m_ValChangingFlag = False
             Else
                 ' Averages how far the height and width sit between the value-10 and value-0
