@@ -8,8 +8,8 @@ Imports System.Reflection
 Public Class MapNavTests
     Private ReadOnly map As New AxMapWinGIS.AxMap With {.NumLayers = 1}
     Private ReadOnly nav As New MapNavControl With {.MaxWidth = 1000, .MaxHeight = 1000, .SliderStepSizeX = 50, .SliderStepSizeY = 50}
-    Private ReadOnly trk As TrackBar = nav.Controls.Find("trkZoomTool", True)(0)
-    Private ReadOnly pad As PictureBox = nav.Controls.Find("picJoyStick", True)(0)
+    Private ReadOnly trk As TrackBar = nav.trkZoomTool
+    Private ReadOnly pad As PictureBox = nav.picJoyStick
 
     Public Sub New()
         SetExtents(0, 0, 1000, 1000)
